@@ -1,0 +1,393 @@
+Namespace velsarex
+Partial Public Class frmMain
+    Inherits DevComponents.DotNetBar.Office2007RibbonForm
+
+    Friend WithEvents TabControl1 As DevComponents.DotNetBar.TabControl
+    Friend WithEvents DataGridViewX1 As DevComponents.DotNetBar.Controls.DataGridViewX
+    Friend WithEvents TabItem2 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents NumericUpDown2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NumericUpDown1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox7 As System.Windows.Forms.ComboBox
+    Private WithEvents TextBoxX11 As DevComponents.DotNetBar.Controls.TextBoxX
+    Private WithEvents TextBoxX10 As DevComponents.DotNetBar.Controls.TextBoxX
+    Private WithEvents TextBoxX8 As DevComponents.DotNetBar.Controls.TextBoxX
+    Private WithEvents TextBoxX9 As DevComponents.DotNetBar.Controls.TextBoxX
+    Private WithEvents TextBoxX17 As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
+    Private WithEvents TextBoxX16 As DevComponents.DotNetBar.Controls.TextBoxX
+
+    Public danyuange As Boolean
+    Public RowOffset As Integer
+    Public SelectedRowLimit As Integer
+
+    Private Sub jisuan()
+        Me.DataGridViewX1.EndEdit()
+        shuju()
+        Me.TabControl1.SelectedTab = Me.TabItem2
+
+        Dim danyuangeshu As Integer
+
+        If Me.ComboBox5.Text = "" Then
+            Dim p As New AlertForm
+            p.labelX2.Text = "请选择测定数据的测试项目"
+            p.BackColor2 = System.Drawing.Color.PaleVioletRed
+            Dim r As System.Drawing.Rectangle = Screen.GetWorkingArea(Me)
+            p.Location = New System.Drawing.Point(r.Right - p.Width, r.Bottom - p.Height)
+            p.Show()
+        End If
+
+        For i = 0 To 9
+            Me.DataGridViewX1.Rows(i).Cells(2).Value = 40
+            Me.DataGridViewX1.Rows(i).Cells(3).Value = 40
+            Me.DataGridViewX1.Rows(i).Cells(4).Value = 40
+            Me.DataGridViewX1.Rows(i).Cells(5).Value = 40
+            Me.DataGridViewX1.Rows(i).Cells(6).Value = 40
+        Next
+
+        DevComponents.DotNetBar.TaskDialog.Show("该项目测试数据已经清除完毕,请输入数据", DevComponents.DotNetBar.eTaskDialogIcon.InformationDescription, "计算-数据清除", "计算-数据清除", DevComponents.DotNetBar.eTaskDialogButton.Ok, DevComponents.DotNetBar.eTaskDialogBackgroundColor.Green)
+
+        ' 开始计算
+        For j = 0 To Me.DataGridViewX1.Rows.Count - 1
+            Dim liangci As Double = 0
+            Dim kk As Integer = 0
+            For k = 2 To 6
+                ' Appending "" turns an empty cell into an empty string, so a blank reading counts
+                ' as 0. CInt rounds each reading to a whole number before summing.
+                kk += CInt(Val(Me.DataGridViewX1.Rows(j).Cells(k).Value & ""))
+
+            Next
+            ' The "/" operator gives a Double here, so the average keeps its decimal. For example,
+            ' readings 40, 41, 42, 43, 44 sum to 210 and give 42.0.
+            liangci = Math.Round(kk / 5, 1)
+            Me.DataGridViewX1.Rows(j).Cells(7).Value = liangci.ToString("0.0")
+
+            If Me.ComboBox5.Text = "鸟嘧啶" Then
+                ' For example, an average of 35 gives 24.5 - 15.75 + 1.25 = 10.0.
+                Me.DataGridViewX1.Rows(j).Cells(8).Value = Math.Round((0.02 * liangci * liangci - (0.45 * liangci) + 1.25), 1).ToString("0.0")
+                'Estimate y=0.02x2 – 0.45x + 1.25
+            End If
+
+            If Me.ComboBox5.Text = "尼马隆" Then
+                Me.DataGridViewX1.Rows(j).Cells(8).Value = Math.Round(0.0017 * (liangci ^ 2.48), 1).ToString("0.0")
+            End If
+        Next
+        ' Rows are added in blocks of 10, so this is the number of groups. For example, 100 rows
+        ' give 10 groups.
+        danyuangeshu = Me.DataGridViewX1.Rows.Count / 10
+        ' Indices 1 to danyuangeshu hold the group means, and index 0 is never used.
+        Dim L(danyuangeshu) As Double
+        Dim k2 As Integer = 0
+        Dim qw As Integer
+        Dim ye As Double
+        ' Every tenth row closes a group. That group's mean of column 8 goes into column 9 of the
+        ' group's first row (k1 - 9) and into L.
+        For k1 = 0 To Me.DataGridViewX1.Rows.Count - 1
+            qw += 1
+            ye += Val(Me.DataGridViewX1.Rows(k1).Cells(8).Value)
+            If qw = 10 Then
+                k2 += 1
+                Me.DataGridViewX1.Rows(k1 - 9).Cells(9).Value = Math.Round(ye / 10, 1).ToString("0.0")
+                L(k2) = Math.Round(ye / 10, 1)
+                ye = 0
+                qw = 0
+            End If
+
+        Next
+
+
+        ' 计算单元格 均值
+        Dim j2 As Double = 0
+        Dim j5 As Double
+        Dim j6 As Double
+        Dim j7 As Double
+        Dim pingfanghe As Double
+        Dim youbiaozhuncha As Boolean
+        ' With 10 or more groups, only the first 10 (rows 0 to 99) enter the mean and spread.
+        If danyuangeshu >= 10 Then
+            For j1 = 0 To 99 Step 10
+                j2 += Val(Me.DataGridViewX1.Rows(j1).Cells(9).Value & "")
+            Next
+            j5 = Math.Round(j2 / 10, 1)
+            For j4 = 0 To 99 Step 10
+                pingfanghe += Val((j5 - Val(Me.DataGridViewX1.Rows(j4).Cells(9).Value)) & "") * Val((j5 - Val(Me.DataGridViewX1.Rows(j4).Cells(9).Value)) & "")
+            Next
+            ' The sample standard deviation divides by n - 1 = 9. j7 is the spread relative to the
+            ' mean. If j5 is 0, the Double division yields Infinity or NaN rather than raising an
+            ' error.
+            j6 = Math.Round((Math.Sqrt(pingfanghe / 9)), 2)
+            j7 = Math.Round(j6 / j5, 2)
+            youbiaozhuncha = True
+        ElseIf danyuangeshu = 6 And Mid(My.Settings.cequ.ToString, 1, 1) = "M" Then
+            For j1 = 0 To 59 Step 10
+                j2 += Val(Me.DataGridViewX1.Rows(j1).Cells(9).Value & "")
+            Next
+            j5 = Math.Round(j2 / 6, 1)
+            For j4 = 0 To 59 Step 10
+                pingfanghe += Val((j5 - Val(Me.DataGridViewX1.Rows(j4).Cells(9).Value)) & "") * Val((j5 - Val(Me.DataGridViewX1.Rows(j4).Cells(9).Value)) & "")
+            Next
+            ' With six groups the divisor is n - 1 = 5.
+            j6 = Math.Round((Math.Sqrt(pingfanghe / 5)), 2)
+            j7 = Math.Round(j6 / j5, 2)
+            youbiaozhuncha = True
+
+        Else
+            ' Without a spread, the deviation boxes show "-" and the characteristic value falls
+            ' back to the lowest group mean.
+            youbiaozhuncha = False
+            For j1 = 0 To Me.DataGridViewX1.Rows.Count - 1 Step 10
+                j2 += Val(Me.DataGridViewX1.Rows(j1).Cells(9).Value & "")
+            Next
+            j5 = Math.Round(j2 / (danyuangeshu), 1)
+        End If
+        ' This is an ascending bubble sort over L(1) to L(danyuangeshu). Afterwards L(1) is the
+        ' smallest group mean, which the code below relies on.
+        For jjj1 = 1 To danyuangeshu
+            For jjj2 = 1 To danyuangeshu - 1
+                If L(jjj2) > L(jjj2 + 1) Then
+                    Dim jjjj2 As Double = L(jjj2 + 1)
+                    L(jjj2 + 1) = L(jjj2)
+                    L(jjj2) = jjjj2
+                End If
+            Next
+        Next
+        Dim liei As Double
+        Dim preci As Double
+        If youbiaozhuncha Then
+            ' When the relative spread is at most 0.21, the characteristic value is mean - 1.8 ×
+            ' deviation. For example, a mean of 30.0 and a deviation of 2.00 give 26.4. Otherwise
+            ' the smallest group mean is used.
+            If j7 <= 0.21 Then
+                liei = Math.Round(j5 - (1.8 * j6), 1)
+                Me.TextBoxX16.Text = liei.ToString("0.0")
+            Else
+                Me.TextBoxX16.Text = L(1).ToString("0.0")
+            End If
+            Me.TextBoxX9.Text = j5.ToString("0.0")
+            Me.TextBoxX10.Text = j6.ToString("0.00")
+            Me.TextBoxX11.Text = j7.ToString("0.00")
+        Else
+            Me.TextBoxX16.Text = L(1).ToString("0.0")
+            Me.TextBoxX9.Text = j5.ToString("0.0")
+            Me.TextBoxX10.Text = "-"
+            Me.TextBoxX11.Text = "-"
+        End If
+
+
+        Me.TextBoxX8.Text = L(1).ToString("0.0")
+        ' Each ladder checks from the highest class downward and keeps the first class whose mean
+        ' and characteristic thresholds both hold. If none match, preci stays 0.
+        If Me.ComboBox5.Text = "鸟嘧啶" Then
+            If j7 <= 0.21 Then
+                If j5 >= 25 And liei >= 18 Then
+                    preci = 25
+                ElseIf j5 >= 20 And liei >= 14 Then
+                    preci = 20
+                ElseIf j5 >= 15 And liei >= 10 Then
+                    preci = 15
+                ElseIf j5 >= 10 And liei >= 6.5 Then
+                    preci = 10
+                ElseIf j5 >= 7.5 And liei >= 5 Then
+                    preci = 7.5
+                End If
+            Else
+                If j5 >= 25 And L(1) >= 22 Then
+                    preci = 25
+                ElseIf j5 >= 20 And L(1) >= 16 Then
+                    preci = 20
+                ElseIf j5 >= 15 And L(1) >= 12 Then
+                    preci = 15
+                ElseIf j5 >= 10 And L(1) >= 7.5 Then
+                    preci = 10
+                ElseIf j5 >= 7.5 And L(1) >= 5.5 Then
+                    preci = 7.5
+                End If
+            End If
+
+        ElseIf Me.ComboBox5.Text = "尼马隆" Then
+            If j7 <= 0.21 Then
+                If j5 >= 30 And liei >= 22 Then
+                    preci = 30
+                ElseIf j5 >= 25 And liei >= 18 Then
+                    preci = 25
+                ElseIf j5 >= 20 And liei >= 14 Then
+                    preci = 20
+                ElseIf j5 >= 15 And liei >= 10 Then
+                    preci = 15
+                ElseIf j5 >= 10 And liei >= 6.5 Then
+                    preci = 10
+                End If
+            Else
+                If j5 >= 30 And L(1) >= 25 Then
+                    preci = 30
+                ElseIf j5 >= 25 And L(1) >= 22 Then
+                    preci = 25
+                ElseIf j5 >= 20 And L(1) >= 16 Then
+                    preci = 20
+                ElseIf j5 >= 15 And L(1) >= 12 Then
+                    preci = 15
+                ElseIf j5 >= 10 And L(1) >= 7.5 Then
+                    preci = 10
+                End If
+            End If
+        End If
+        If Not Me.ComboBox7.Text.ToString = "" Then
+            ' Mid from position 3 drops the first two characters, and Val reads the number that
+            ' follows. The result passes when that number is at most preci. An empty selection
+            ' leaves the previous verdict in TextBoxX17.
+            If Val(Mid(Me.ComboBox7.Text.ToString, 3)) <= preci Then
+                Me.TextBoxX17.Text = "合格"
+            Else
+                Me.TextBoxX17.Text = "不合格"
+            End If
+        End If
+
+    End Sub
+    Private Sub ILabel141_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        jisuan()
+    End Sub
+    Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        shuju()
+
+        Dim pc1 As Integer
+        Dim pc2 As Integer
+
+        ' An empty grid is laid out first so there are rows to fill.
+        If Me.DataGridViewX1.Rows.Count = 0 Then
+            chongzhicequ()
+        End If
+        Me.TabControl1.SelectedTab = Me.TabItem2
+        If Me.NumericUpDown1.Text = "" Or Me.NumericUpDown2.Text = "" Then
+            Dim p As New AlertForm
+            p.labelX2.Text = "请选择随机生产数据的上下限"
+            p.BackColor2 = System.Drawing.Color.Yellow
+            Dim r As System.Drawing.Rectangle = Screen.GetWorkingArea(Me)
+            p.Location = New System.Drawing.Point(r.Right - p.Width, r.Bottom - p.Height)
+            p.Show()
+            Exit Sub
+        End If
+        ' The text is converted to Integer, so any decimal part of the bounds is rounded.
+        pc1 = Me.NumericUpDown1.Text
+        pc2 = Me.NumericUpDown2.Text
+        ' Equal bounds are accepted.
+        If pc1 > pc2 Then
+            Dim p As New AlertForm
+            p.labelX2.Text = "请选择随机生产数据的上限比下限大"
+            p.BackColor2 = System.Drawing.Color.PaleVioletRed
+            Dim r As System.Drawing.Rectangle = Screen.GetWorkingArea(Me)
+            p.Location = New System.Drawing.Point(r.Right - p.Width, r.Bottom - p.Height)
+            p.Show()
+        Else
+            Dim pc As New System.Random
+            For i = 0 To Me.DataGridViewX1.Rows.Count - 1
+                For j = 2 To 6
+                    ' Random.Next excludes its upper bound, so values fall from pc1 to pc2 - 1.
+                    ' When the bounds are equal it returns pc1.
+                    Me.DataGridViewX1.Rows(i).Cells(j).Value = pc.Next(pc1, pc2)
+                Next
+            Next
+        End If
+        jisuan()
+    End Sub
+    Private Sub Button24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Call chongzhigoujian()
+    End Sub
+    Public Sub chongzhicequ()
+        Me.TabControl1.SelectedTab = Me.TabItem2
+        Dim kkk As Integer = 0
+        Dim alp As Integer = 0
+        Me.ComboBox5.Text = ""
+        Me.ComboBox4.Text = ""
+
+        ' Rows must start from zero because each new row is addressed as K2 + kkk.
+        Me.DataGridViewX1.Rows.Clear()
+
+        Dim k As Integer
+        Try
+            ' The layout setting fixes the group count: 10 for 篮子法, 6 for 片碟法, and the number
+            ' after "M" for M-settings. Anything else gives 10.
+            If My.Settings.cequ = "篮子法" Then
+                k = 10
+            ElseIf My.Settings.cequ = "片碟法" Then
+                k = 6
+            ElseIf Mid(My.Settings.cequ.ToString, 1, 1) = "M" Then
+                ' Text after "M" that does not convert to Integer throws. The Catch then falls
+                ' back to 10 groups. "M0" leaves the grid empty.
+                k = Mid(My.Settings.cequ.ToString, 2)
+            Else
+                k = 10
+            End If
+        Catch ex As Exception
+            k = 10
+        End Try
+        For k1 = 1 To k
+            For K2 = 0 To 9
+                Me.DataGridViewX1.Rows.Add()
+                Me.DataGridViewX1.Rows(K2 + kkk).Cells(1).Value = K2 + 1
+                ' Only groups 1, 3, 5, 7 and 9 are yellow. Every other group, including any beyond
+                ' 9, is azure.
+                If k1 = 1 Or k1 = 3 Or k1 = 5 Or k1 = 7 Or k1 = 9 Then
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(0).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(1).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(2).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(3).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(4).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(5).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(6).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(7).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(8).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(9).Style.BackColor = System.Drawing.Color.LightYellow
+
+
+                Else
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(0).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(1).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(2).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(3).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(4).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(5).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(6).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(7).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(8).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(9).Style.BackColor = System.Drawing.Color.Azure
+
+                End If
+            Next
+            alp = alp + 1
+            kkk = kkk + 10
+            ' kkk has already advanced, so kkk - 10 is the first row of the group just built. That
+            ' row's column 0 gets the group number.
+            Me.DataGridViewX1.Rows(kkk - 10).Cells(0).Value = alp
+        Next
+
+    End Sub
+
+    Private Sub Button25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        chongzhicequ()
+    End Sub
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Try
+            Me.TabControl1.SelectedTab = Me.TabItem2
+            For Each ss As DataGridViewCell In Me.DataGridViewX1.SelectedCells
+                ' Only the five reading columns are blanked. Computed columns 7 to 9 keep their
+                ' values until the next calculation.
+                If ss.ColumnIndex = 2 Or ss.ColumnIndex = 3 Or ss.ColumnIndex = 4 Or ss.ColumnIndex = 5 Or ss.ColumnIndex = 6 Then
+                    ss.Value = ""
+
+                End If
+            Next
+            SendKeys.Send("{ENTER}")
+            If Me.SelectedRowLimit >= 6 Then
+
+                ' Any exception here, such as a row index past the end, is swallowed. danyuange is
+                ' still set afterwards.
+                Me.DataGridViewX1.CurrentCell = Me.DataGridViewX1.Rows(RowOffset + 1).Cells(0)
+            End If
+
+        Catch ex As Exception
+
+        End Try
+        danyuange = True
+    End Sub
+End Class
+End Namespace
