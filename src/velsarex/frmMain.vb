@@ -1,5 +1,5 @@
 Namespace velsarex
-Partial Public Class frmMain
+Partial Public Class MainForm
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
     Friend WithEvents TabControl1 As DevComponents.DotNetBar.TabControl
@@ -388,6 +388,23 @@ Partial Public Class frmMain
 
         End Try
         danyuange = True
+    End Sub
+
+    ' 数据: commits what is being typed in the grid, so that the values that follow are the ones on screen.
+    Private Sub shuju()
+        Me.DataGridViewX1.EndEdit()
+    End Sub
+
+    ' 重置构件: lays the test areas out anew and clears the class and the six results.
+    Public Sub chongzhigoujian()
+        chongzhicequ()
+        Me.ComboBox7.Text = ""
+        Me.TextBoxX8.Text = ""
+        Me.TextBoxX9.Text = ""
+        Me.TextBoxX10.Text = ""
+        Me.TextBoxX11.Text = ""
+        Me.TextBoxX16.Text = ""
+        Me.TextBoxX17.Text = ""
     End Sub
 End Class
 End Namespace
