@@ -243,10 +243,10 @@ Partial Public Class MainForm
         End If
 
     End Sub
-    Private Sub ILabel141_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ILabel141_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ILabel141.Click
         jisuan()
     End Sub
-    Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button23.Click
         shuju()
 
         Dim pc1 As Integer
@@ -289,7 +289,7 @@ Partial Public Class MainForm
         End If
         jisuan()
     End Sub
-    Private Sub Button24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button24.Click
         Call chongzhigoujian()
     End Sub
     Public Sub chongzhicequ()
@@ -362,10 +362,10 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub Button25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button25.Click
         chongzhicequ()
     End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Try
             Me.TabControl1.SelectedTab = Me.TabItem2
             For Each ss As DataGridViewCell In Me.DataGridViewX1.SelectedCells
