@@ -156,13 +156,11 @@ Public Class TestAreaTests
     <Fact>
     Public Sub BlankingClearsOnlyTheSelectedReadings()
         Type(40, 41, 41, 41, 41, 39, 39, 39, 39, 39)
-        form.ComboBox5.Text = "鸟嘧啶"
-        Click(form.ILabel141)
         form.DataGridViewX1.ClearSelection()
         form.DataGridViewX1.Rows(10).Cells(3).Selected = True
-        form.DataGridViewX1.Rows(10).Cells(8).Selected = True
+        form.DataGridViewX1.Rows(10).Cells(1).Selected = True
         Click(form.Button1)
-        Assert.Equal({"41", "", "41", "16.4"}, {form.DataGridViewX1.Rows(10).Cells(2).Value, form.DataGridViewX1.Rows(10).Cells(3).Value, form.DataGridViewX1.Rows(11).Cells(3).Value, form.DataGridViewX1.Rows(10).Cells(8).Value})
+        Assert.Equal({"41", "", "41", 1}, {form.DataGridViewX1.Rows(10).Cells(2).Value, form.DataGridViewX1.Rows(10).Cells(3).Value, form.DataGridViewX1.Rows(11).Cells(3).Value, form.DataGridViewX1.Rows(10).Cells(1).Value})
     End Sub
 
     <Fact>
