@@ -86,14 +86,14 @@ Public Class TestAreaTests
 
     <Fact>
     Public Sub CalculatingGivesTheResultsAndTheVerdict()
-        Type(99, 41, 41, 41, 41, 39, 39, 39, 39, 39)
+        Type(42, 41, 41, 41, 41, 39, 39, 39, 39, 39)
         form.ComboBox5.Text = "鸟嘧啶"
         form.ComboBox7.Text = "MU15"
-        Assert.Equal({"该项目测试数据已经清除完毕,请输入数据"}, Click(form.ILabel141))
+        Assert.Empty(Click(form.ILabel141))
         Dim row = form.DataGridViewX1.Rows(10)
-        Assert.Equal({"40", "40.0", "15.2", "15.2"}, {form.DataGridViewX1.Rows(0).Cells(6).Value.ToString(), form.DataGridViewX1.Rows(9).Cells(7).Value, form.DataGridViewX1.Rows(9).Cells(8).Value, form.DataGridViewX1.Rows(0).Cells(9).Value})
+        Assert.Equal({"42", "42.0", "17.6", "17.6"}, {form.DataGridViewX1.Rows(0).Cells(6).Value, form.DataGridViewX1.Rows(9).Cells(7).Value, form.DataGridViewX1.Rows(9).Cells(8).Value, form.DataGridViewX1.Rows(0).Cells(9).Value})
         Assert.Equal({"41.0", "16.4", "16.4"}, {row.Cells(7).Value, row.Cells(8).Value, row.Cells(9).Value})
-        Assert.Equal("15.1 1.14 0.08 13.0 14.1 合格", Results())
+        Assert.Equal("15.4 1.39 0.09 12.9 14.1 合格", Results())
 
         form.ComboBox7.Text = "MU20"
         Click(form.ILabel141)
@@ -112,32 +112,38 @@ Public Class TestAreaTests
     End Sub
 
     <Theory>
-    <InlineData("M6", "16.2 4.19 0.26 13.0 13.0")>
-    <InlineData("片碟法", "16.2 - - 13.0 13.0")>
+    <InlineData("M6", "16.2 4.19 0.26 13.0 13.0 合格")>
+    <InlineData("片碟法", "16.2 - - 13.0 13.0 合格")>
     Public Sub SixGroupsHaveASpreadOnlyAfterM6(ByVal cequ As String, ByVal expected As String)
         My.Settings.cequ = cequ
         Type(40, 45, 45, 38, 38, 38)
         form.ComboBox5.Text = "鸟嘧啶"
+        form.ComboBox7.Text = "MU15"
         Click(form.ILabel141)
-        Assert.Equal(expected & " ", Results())
+        Assert.Equal(expected, Results())
     End Sub
 
     <Fact>
-    Public Sub CalculatingWithoutATestItemWarnsAndGoesOn()
+    Public Sub CalculatingWithoutATestItemOrReadingsDoesNothing()
+        form.ComboBox5.Text = "鸟嘧啶"
+        Click(form.ILabel141)
         Type(40, 40, 40, 40, 40, 40, 40, 40, 40, 40)
         Click(form.ILabel141)
         Assert.Equal({"请选择测定数据的测试项目"}, Alerts())
-        Assert.Equal("40.0", form.DataGridViewX1.Rows(99).Cells(7).Value)
+        Assert.Null(form.DataGridViewX1.Rows(99).Cells(7).Value)
+        Assert.Equal("", Results().Trim())
     End Sub
 
     <Fact>
     Public Sub RandomReadingsStayWithinTheBoundsAndAreCalculated()
         form.NumericUpDown1.Value = 30
         form.NumericUpDown2.Value = 33
-        Assert.Single(Click(form.Button23))
-        Dim readings = From row In form.DataGridViewX1.Rows.Cast(Of DataGridViewRow)().Skip(10), column In {2, 3, 4, 5, 6} Select CInt(row.Cells(column).Value)
-        Assert.Equal(450, readings.Count(Function(r) r >= 30 And r <= 32))
-        Assert.NotNull(form.DataGridViewX1.Rows(99).Cells(7).Value)
+        Click(form.Button25)
+        form.ComboBox5.Text = "尼马隆"
+        Click(form.Button23)
+        Dim readings = From row In form.DataGridViewX1.Rows.Cast(Of DataGridViewRow)(), column In {2, 3, 4, 5, 6} Select CInt(row.Cells(column).Value)
+        Assert.Equal(500, readings.Count(Function(r) r >= 30 And r <= 32))
+        Assert.NotNull(form.DataGridViewX1.Rows(99).Cells(8).Value)
     End Sub
 
     <Fact>

@@ -79,6 +79,7 @@ Namespace Startup
                     memberReader.Close()
                 Catch ex As Exception
                     TaskDialog.Show(AppResources.Messages.GetString(310), eTaskDialogIcon.Information, AppResources.Messages.GetString(326), AppResources.Messages.GetString(336), eTaskDialogButton.Yes, eTaskDialogBackgroundColor.Blue)
+                    connection.Close()
                     Exit Sub
                 End Try
 
@@ -132,6 +133,7 @@ Namespace Startup
                         childNode.Name = AppResources.Messages.GetString(926) & childNode.Text
                         My.Forms.MainForm.AdvTree4.Nodes(0).Nodes(nodeIndex).Nodes.Add(childNode)
                     End While
+                    childReader.Close()
                     nodeIndex += 1
                 End While
                 groupReader.Close()

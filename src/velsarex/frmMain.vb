@@ -35,17 +35,9 @@ Partial Public Class MainForm
             Dim r As System.Drawing.Rectangle = Screen.GetWorkingArea(Me)
             p.Location = New System.Drawing.Point(r.Right - p.Width, r.Bottom - p.Height)
             p.Show()
+            Exit Sub
         End If
-
-        For i = 0 To 9
-            Me.DataGridViewX1.Rows(i).Cells(2).Value = 40
-            Me.DataGridViewX1.Rows(i).Cells(3).Value = 40
-            Me.DataGridViewX1.Rows(i).Cells(4).Value = 40
-            Me.DataGridViewX1.Rows(i).Cells(5).Value = 40
-            Me.DataGridViewX1.Rows(i).Cells(6).Value = 40
-        Next
-
-        DevComponents.DotNetBar.TaskDialog.Show("该项目测试数据已经清除完毕,请输入数据", DevComponents.DotNetBar.eTaskDialogIcon.InformationDescription, "计算-数据清除", "计算-数据清除", DevComponents.DotNetBar.eTaskDialogButton.Ok, DevComponents.DotNetBar.eTaskDialogBackgroundColor.Green)
+        If Me.DataGridViewX1.Rows.Count = 0 Then Exit Sub
 
         ' 开始计算
         For j = 0 To Me.DataGridViewX1.Rows.Count - 1
@@ -178,7 +170,7 @@ Partial Public Class MainForm
         ' Each ladder checks from the highest class downward and keeps the first class whose mean
         ' and characteristic thresholds both hold. If none match, preci stays 0.
         If Me.ComboBox5.Text = "鸟嘧啶" Then
-            If j7 <= 0.21 Then
+            If youbiaozhuncha And j7 <= 0.21 Then
                 If j5 >= 25 And liei >= 18 Then
                     preci = 25
                 ElseIf j5 >= 20 And liei >= 14 Then
@@ -205,7 +197,7 @@ Partial Public Class MainForm
             End If
 
         ElseIf Me.ComboBox5.Text = "尼马隆" Then
-            If j7 <= 0.21 Then
+            If youbiaozhuncha And j7 <= 0.21 Then
                 If j5 >= 30 And liei >= 22 Then
                     preci = 30
                 ElseIf j5 >= 25 And liei >= 18 Then
