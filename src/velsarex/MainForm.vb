@@ -110,7 +110,7 @@ Partial Public Class MainForm
             j6 = Math.Round((Math.Sqrt(pingfanghe / 9)), 2)
             j7 = Math.Round(j6 / j5, 2)
             youbiaozhuncha = True
-        ElseIf danyuangeshu = 6 And Mid(My.Settings.cequ.ToString, 1, 1) = "M" Then
+        ElseIf danyuangeshu = 6 And Mid(My.Settings.cequ, 1, 1) = "M" Then
             For j1 = 0 To 59 Step 10
                 j2 += Val(Me.DataGridViewX1.Rows(j1).Cells(9).Value & "")
             Next
@@ -223,11 +223,11 @@ Partial Public Class MainForm
                 End If
             End If
         End If
-        If Not Me.ComboBox7.Text.ToString = "" Then
+        If Not Me.ComboBox7.Text = "" Then
             ' Mid from position 3 drops the first two characters, and Val reads the number that
             ' follows. The result passes when that number is at most preci. An empty selection
             ' leaves the previous verdict in TextBoxX17.
-            If Val(Mid(Me.ComboBox7.Text.ToString, 3)) <= preci Then
+            If Val(Mid(Me.ComboBox7.Text, 3)) <= preci Then
                 Me.TextBoxX17.Text = "合格"
             Else
                 Me.TextBoxX17.Text = "不合格"
@@ -302,10 +302,10 @@ Partial Public Class MainForm
                 k = 10
             ElseIf My.Settings.cequ = "片碟法" Then
                 k = 6
-            ElseIf Mid(My.Settings.cequ.ToString, 1, 1) = "M" Then
+            ElseIf Mid(My.Settings.cequ, 1, 1) = "M" Then
                 ' Text after "M" that does not convert to Integer throws. The Catch then falls
                 ' back to 10 groups. "M0" leaves the grid empty.
-                k = Mid(My.Settings.cequ.ToString, 2)
+                k = Mid(My.Settings.cequ, 2)
             Else
                 k = 10
             End If
