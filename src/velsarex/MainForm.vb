@@ -42,16 +42,16 @@ Partial Public Class MainForm
         ' 开始计算
         For j = 0 To Me.DataGridViewX1.Rows.Count - 1
             Dim liangci As Double = 0
-            Dim kk As Integer = 0
+            Dim readingSum As Integer = 0
             For k = 2 To 6
                 ' Appending "" turns an empty cell into an empty string, so a blank reading counts
                 ' as 0. CInt rounds each reading to a whole number before summing.
-                kk += CInt(Val(Me.DataGridViewX1.Rows(j).Cells(k).Value & ""))
+                readingSum += CInt(Val(Me.DataGridViewX1.Rows(j).Cells(k).Value & ""))
 
             Next
             ' The "/" operator gives a Double here, so the average keeps its decimal. For example,
             ' readings 40, 41, 42, 43, 44 sum to 210 and give 42.0.
-            liangci = Math.Round(kk / 5, 1)
+            liangci = Math.Round(readingSum / 5, 1)
             Me.DataGridViewX1.Rows(j).Cells(7).Value = liangci.ToString("0.0")
 
             If Me.ComboBox5.Text = "鸟嘧啶" Then
@@ -69,58 +69,58 @@ Partial Public Class MainForm
         danyuangeshu = Me.DataGridViewX1.Rows.Count / 10
         ' Indices 1 to danyuangeshu hold the group means, and index 0 is never used.
         Dim L(danyuangeshu) As Double
-        Dim k2 As Integer = 0
-        Dim qw As Integer
-        Dim ye As Double
+        Dim groupNumber As Integer = 0
+        Dim rowsInGroup As Integer
+        Dim groupSum As Double
         ' Every tenth row closes a group. That group's mean of column 8 goes into column 9 of the
         ' group's first row (k1 - 9) and into L.
         For k1 = 0 To Me.DataGridViewX1.Rows.Count - 1
-            qw += 1
-            ye += Val(Me.DataGridViewX1.Rows(k1).Cells(8).Value)
-            If qw = 10 Then
-                k2 += 1
-                Me.DataGridViewX1.Rows(k1 - 9).Cells(9).Value = Math.Round(ye / 10, 1).ToString("0.0")
-                L(k2) = Math.Round(ye / 10, 1)
-                ye = 0
-                qw = 0
+            rowsInGroup += 1
+            groupSum += Val(Me.DataGridViewX1.Rows(k1).Cells(8).Value)
+            If rowsInGroup = 10 Then
+                groupNumber += 1
+                Me.DataGridViewX1.Rows(k1 - 9).Cells(9).Value = Math.Round(groupSum / 10, 1).ToString("0.0")
+                L(groupNumber) = Math.Round(groupSum / 10, 1)
+                groupSum = 0
+                rowsInGroup = 0
             End If
 
         Next
 
 
         ' 计算单元格 均值
-        Dim j2 As Double = 0
-        Dim j5 As Double
-        Dim j6 As Double
-        Dim j7 As Double
+        Dim meanSum As Double = 0
+        Dim mean As Double
+        Dim deviation As Double
+        Dim variation As Double
         Dim pingfanghe As Double
         Dim youbiaozhuncha As Boolean
         ' With 10 or more groups, only the first 10 (rows 0 to 99) enter the mean and spread.
         If danyuangeshu >= 10 Then
             For j1 = 0 To 99 Step 10
-                j2 += Val(Me.DataGridViewX1.Rows(j1).Cells(9).Value & "")
+                meanSum += Val(Me.DataGridViewX1.Rows(j1).Cells(9).Value & "")
             Next
-            j5 = Math.Round(j2 / 10, 1)
+            mean = Math.Round(meanSum / 10, 1)
             For j4 = 0 To 99 Step 10
-                pingfanghe += Val((j5 - Val(Me.DataGridViewX1.Rows(j4).Cells(9).Value)) & "") * Val((j5 - Val(Me.DataGridViewX1.Rows(j4).Cells(9).Value)) & "")
+                pingfanghe += Val((mean - Val(Me.DataGridViewX1.Rows(j4).Cells(9).Value)) & "") * Val((mean - Val(Me.DataGridViewX1.Rows(j4).Cells(9).Value)) & "")
             Next
-            ' The sample standard deviation divides by n - 1 = 9. j7 is the spread relative to the
-            ' mean. If j5 is 0, the Double division yields Infinity or NaN rather than raising an
-            ' error.
-            j6 = Math.Round((Math.Sqrt(pingfanghe / 9)), 2)
-            j7 = Math.Round(j6 / j5, 2)
+            ' The sample standard deviation divides by n - 1 = 9. variation is the spread relative to
+            ' the mean. If mean is 0, the Double division yields Infinity or NaN rather than raising
+            ' an error.
+            deviation = Math.Round((Math.Sqrt(pingfanghe / 9)), 2)
+            variation = Math.Round(deviation / mean, 2)
             youbiaozhuncha = True
         ElseIf danyuangeshu = 6 And Mid(My.Settings.cequ, 1, 1) = "M" Then
             For j1 = 0 To 59 Step 10
-                j2 += Val(Me.DataGridViewX1.Rows(j1).Cells(9).Value & "")
+                meanSum += Val(Me.DataGridViewX1.Rows(j1).Cells(9).Value & "")
             Next
-            j5 = Math.Round(j2 / 6, 1)
+            mean = Math.Round(meanSum / 6, 1)
             For j4 = 0 To 59 Step 10
-                pingfanghe += Val((j5 - Val(Me.DataGridViewX1.Rows(j4).Cells(9).Value)) & "") * Val((j5 - Val(Me.DataGridViewX1.Rows(j4).Cells(9).Value)) & "")
+                pingfanghe += Val((mean - Val(Me.DataGridViewX1.Rows(j4).Cells(9).Value)) & "") * Val((mean - Val(Me.DataGridViewX1.Rows(j4).Cells(9).Value)) & "")
             Next
             ' With six groups the divisor is n - 1 = 5.
-            j6 = Math.Round((Math.Sqrt(pingfanghe / 5)), 2)
-            j7 = Math.Round(j6 / j5, 2)
+            deviation = Math.Round((Math.Sqrt(pingfanghe / 5)), 2)
+            variation = Math.Round(deviation / mean, 2)
             youbiaozhuncha = True
 
         Else
@@ -128,18 +128,18 @@ Partial Public Class MainForm
             ' back to the lowest group mean.
             youbiaozhuncha = False
             For j1 = 0 To Me.DataGridViewX1.Rows.Count - 1 Step 10
-                j2 += Val(Me.DataGridViewX1.Rows(j1).Cells(9).Value & "")
+                meanSum += Val(Me.DataGridViewX1.Rows(j1).Cells(9).Value & "")
             Next
-            j5 = Math.Round(j2 / (danyuangeshu), 1)
+            mean = Math.Round(meanSum / (danyuangeshu), 1)
         End If
         ' This is an ascending bubble sort over L(1) to L(danyuangeshu). Afterwards L(1) is the
         ' smallest group mean, which the code below relies on.
-        For jjj1 = 1 To danyuangeshu
-            For jjj2 = 1 To danyuangeshu - 1
-                If L(jjj2) > L(jjj2 + 1) Then
-                    Dim jjjj2 As Double = L(jjj2 + 1)
-                    L(jjj2 + 1) = L(jjj2)
-                    L(jjj2) = jjjj2
+        For pass = 1 To danyuangeshu
+            For n = 1 To danyuangeshu - 1
+                If L(n) > L(n + 1) Then
+                    Dim smaller As Double = L(n + 1)
+                    L(n + 1) = L(n)
+                    L(n) = smaller
                 End If
             Next
         Next
@@ -149,18 +149,18 @@ Partial Public Class MainForm
             ' When the relative spread is at most 0.21, the characteristic value is mean - 1.8 ×
             ' deviation. For example, a mean of 30.0 and a deviation of 2.00 give 26.4. Otherwise
             ' the smallest group mean is used.
-            If j7 <= 0.21 Then
-                liei = Math.Round(j5 - (1.8 * j6), 1)
+            If variation <= 0.21 Then
+                liei = Math.Round(mean - (1.8 * deviation), 1)
                 Me.TextBoxX16.Text = liei.ToString("0.0")
             Else
                 Me.TextBoxX16.Text = L(1).ToString("0.0")
             End If
-            Me.TextBoxX9.Text = j5.ToString("0.0")
-            Me.TextBoxX10.Text = j6.ToString("0.00")
-            Me.TextBoxX11.Text = j7.ToString("0.00")
+            Me.TextBoxX9.Text = mean.ToString("0.0")
+            Me.TextBoxX10.Text = deviation.ToString("0.00")
+            Me.TextBoxX11.Text = variation.ToString("0.00")
         Else
             Me.TextBoxX16.Text = L(1).ToString("0.0")
-            Me.TextBoxX9.Text = j5.ToString("0.0")
+            Me.TextBoxX9.Text = mean.ToString("0.0")
             Me.TextBoxX10.Text = "-"
             Me.TextBoxX11.Text = "-"
         End If
@@ -170,55 +170,55 @@ Partial Public Class MainForm
         ' Each ladder checks from the highest class downward and keeps the first class whose mean
         ' and characteristic thresholds both hold. If none match, preci stays 0.
         If Me.ComboBox5.Text = "鸟嘧啶" Then
-            If youbiaozhuncha And j7 <= 0.21 Then
-                If j5 >= 25 And liei >= 18 Then
+            If youbiaozhuncha And variation <= 0.21 Then
+                If mean >= 25 And liei >= 18 Then
                     preci = 25
-                ElseIf j5 >= 20 And liei >= 14 Then
+                ElseIf mean >= 20 And liei >= 14 Then
                     preci = 20
-                ElseIf j5 >= 15 And liei >= 10 Then
+                ElseIf mean >= 15 And liei >= 10 Then
                     preci = 15
-                ElseIf j5 >= 10 And liei >= 6.5 Then
+                ElseIf mean >= 10 And liei >= 6.5 Then
                     preci = 10
-                ElseIf j5 >= 7.5 And liei >= 5 Then
+                ElseIf mean >= 7.5 And liei >= 5 Then
                     preci = 7.5
                 End If
             Else
-                If j5 >= 25 And L(1) >= 22 Then
+                If mean >= 25 And L(1) >= 22 Then
                     preci = 25
-                ElseIf j5 >= 20 And L(1) >= 16 Then
+                ElseIf mean >= 20 And L(1) >= 16 Then
                     preci = 20
-                ElseIf j5 >= 15 And L(1) >= 12 Then
+                ElseIf mean >= 15 And L(1) >= 12 Then
                     preci = 15
-                ElseIf j5 >= 10 And L(1) >= 7.5 Then
+                ElseIf mean >= 10 And L(1) >= 7.5 Then
                     preci = 10
-                ElseIf j5 >= 7.5 And L(1) >= 5.5 Then
+                ElseIf mean >= 7.5 And L(1) >= 5.5 Then
                     preci = 7.5
                 End If
             End If
 
         ElseIf Me.ComboBox5.Text = "尼马隆" Then
-            If youbiaozhuncha And j7 <= 0.21 Then
-                If j5 >= 30 And liei >= 22 Then
+            If youbiaozhuncha And variation <= 0.21 Then
+                If mean >= 30 And liei >= 22 Then
                     preci = 30
-                ElseIf j5 >= 25 And liei >= 18 Then
+                ElseIf mean >= 25 And liei >= 18 Then
                     preci = 25
-                ElseIf j5 >= 20 And liei >= 14 Then
+                ElseIf mean >= 20 And liei >= 14 Then
                     preci = 20
-                ElseIf j5 >= 15 And liei >= 10 Then
+                ElseIf mean >= 15 And liei >= 10 Then
                     preci = 15
-                ElseIf j5 >= 10 And liei >= 6.5 Then
+                ElseIf mean >= 10 And liei >= 6.5 Then
                     preci = 10
                 End If
             Else
-                If j5 >= 30 And L(1) >= 25 Then
+                If mean >= 30 And L(1) >= 25 Then
                     preci = 30
-                ElseIf j5 >= 25 And L(1) >= 22 Then
+                ElseIf mean >= 25 And L(1) >= 22 Then
                     preci = 25
-                ElseIf j5 >= 20 And L(1) >= 16 Then
+                ElseIf mean >= 20 And L(1) >= 16 Then
                     preci = 20
-                ElseIf j5 >= 15 And L(1) >= 12 Then
+                ElseIf mean >= 15 And L(1) >= 12 Then
                     preci = 15
-                ElseIf j5 >= 10 And L(1) >= 7.5 Then
+                ElseIf mean >= 10 And L(1) >= 7.5 Then
                     preci = 10
                 End If
             End If
@@ -241,8 +241,8 @@ Partial Public Class MainForm
     Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button23.Click
         shuju()
 
-        Dim pc1 As Integer
-        Dim pc2 As Integer
+        Dim lowerBound As Integer
+        Dim upperBound As Integer
 
         ' An empty grid is laid out first so there are rows to fill.
         If Me.DataGridViewX1.Rows.Count = 0 Then
@@ -259,10 +259,10 @@ Partial Public Class MainForm
             Exit Sub
         End If
         ' The text is converted to Integer, so any decimal part of the bounds is rounded.
-        pc1 = Me.NumericUpDown1.Text
-        pc2 = Me.NumericUpDown2.Text
+        lowerBound = Me.NumericUpDown1.Text
+        upperBound = Me.NumericUpDown2.Text
         ' Equal bounds are accepted.
-        If pc1 > pc2 Then
+        If lowerBound > upperBound Then
             Dim p As New AlertForm
             p.labelX2.Text = "请选择随机生产数据的上限比下限大"
             p.BackColor2 = System.Drawing.Color.PaleVioletRed
@@ -270,12 +270,12 @@ Partial Public Class MainForm
             p.Location = New System.Drawing.Point(r.Right - p.Width, r.Bottom - p.Height)
             p.Show()
         Else
-            Dim pc As New System.Random
+            Dim generator As New System.Random
             For i = 0 To Me.DataGridViewX1.Rows.Count - 1
                 For j = 2 To 6
-                    ' Random.Next excludes its upper bound, so values fall from pc1 to pc2 - 1.
-                    ' When the bounds are equal it returns pc1.
-                    Me.DataGridViewX1.Rows(i).Cells(j).Value = pc.Next(pc1, pc2)
+                    ' Random.Next excludes its upper bound, so values fall from lowerBound to
+                    ' upperBound - 1. When the bounds are equal it returns lowerBound.
+                    Me.DataGridViewX1.Rows(i).Cells(j).Value = generator.Next(lowerBound, upperBound)
                 Next
             Next
         End If
@@ -286,12 +286,12 @@ Partial Public Class MainForm
     End Sub
     Public Sub chongzhicequ()
         Me.TabControl1.SelectedTab = Me.TabItem2
-        Dim kkk As Integer = 0
-        Dim alp As Integer = 0
+        Dim firstRow As Integer = 0
+        Dim groupNumber As Integer = 0
         Me.ComboBox5.Text = ""
         Me.ComboBox4.Text = ""
 
-        ' Rows must start from zero because each new row is addressed as K2 + kkk.
+        ' Rows must start from zero because each new row is addressed as rowInGroup + firstRow.
         Me.DataGridViewX1.Rows.Clear()
 
         Dim k As Integer
@@ -313,43 +313,43 @@ Partial Public Class MainForm
             k = 10
         End Try
         For k1 = 1 To k
-            For K2 = 0 To 9
+            For rowInGroup = 0 To 9
                 Me.DataGridViewX1.Rows.Add()
-                Me.DataGridViewX1.Rows(K2 + kkk).Cells(1).Value = K2 + 1
+                Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(1).Value = rowInGroup + 1
                 ' Only groups 1, 3, 5, 7 and 9 are yellow. Every other group, including any beyond
                 ' 9, is azure.
                 If k1 = 1 Or k1 = 3 Or k1 = 5 Or k1 = 7 Or k1 = 9 Then
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(0).Style.BackColor = System.Drawing.Color.LightYellow
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(1).Style.BackColor = System.Drawing.Color.LightYellow
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(2).Style.BackColor = System.Drawing.Color.LightYellow
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(3).Style.BackColor = System.Drawing.Color.LightYellow
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(4).Style.BackColor = System.Drawing.Color.LightYellow
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(5).Style.BackColor = System.Drawing.Color.LightYellow
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(6).Style.BackColor = System.Drawing.Color.LightYellow
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(7).Style.BackColor = System.Drawing.Color.LightYellow
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(8).Style.BackColor = System.Drawing.Color.LightYellow
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(9).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(0).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(1).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(2).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(3).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(4).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(5).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(6).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(7).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(8).Style.BackColor = System.Drawing.Color.LightYellow
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(9).Style.BackColor = System.Drawing.Color.LightYellow
 
 
                 Else
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(0).Style.BackColor = System.Drawing.Color.Azure
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(1).Style.BackColor = System.Drawing.Color.Azure
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(2).Style.BackColor = System.Drawing.Color.Azure
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(3).Style.BackColor = System.Drawing.Color.Azure
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(4).Style.BackColor = System.Drawing.Color.Azure
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(5).Style.BackColor = System.Drawing.Color.Azure
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(6).Style.BackColor = System.Drawing.Color.Azure
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(7).Style.BackColor = System.Drawing.Color.Azure
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(8).Style.BackColor = System.Drawing.Color.Azure
-                    Me.DataGridViewX1.Rows(K2 + kkk).Cells(9).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(0).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(1).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(2).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(3).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(4).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(5).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(6).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(7).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(8).Style.BackColor = System.Drawing.Color.Azure
+                    Me.DataGridViewX1.Rows(rowInGroup + firstRow).Cells(9).Style.BackColor = System.Drawing.Color.Azure
 
                 End If
             Next
-            alp = alp + 1
-            kkk = kkk + 10
-            ' kkk has already advanced, so kkk - 10 is the first row of the group just built. That
-            ' row's column 0 gets the group number.
-            Me.DataGridViewX1.Rows(kkk - 10).Cells(0).Value = alp
+            groupNumber = groupNumber + 1
+            firstRow = firstRow + 10
+            ' firstRow has already moved on to the next group, so firstRow - 10 is the first row of
+            ' the group just built. That row's column 0 gets the group number.
+            Me.DataGridViewX1.Rows(firstRow - 10).Cells(0).Value = groupNumber
         Next
 
     End Sub
@@ -360,11 +360,11 @@ Partial Public Class MainForm
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Try
             Me.TabControl1.SelectedTab = Me.TabItem2
-            For Each ss As DataGridViewCell In Me.DataGridViewX1.SelectedCells
+            For Each cell As DataGridViewCell In Me.DataGridViewX1.SelectedCells
                 ' Only the five reading columns are blanked. Computed columns 7 to 9 keep their
                 ' values until the next calculation.
-                If ss.ColumnIndex = 2 Or ss.ColumnIndex = 3 Or ss.ColumnIndex = 4 Or ss.ColumnIndex = 5 Or ss.ColumnIndex = 6 Then
-                    ss.Value = ""
+                If cell.ColumnIndex = 2 Or cell.ColumnIndex = 3 Or cell.ColumnIndex = 4 Or cell.ColumnIndex = 5 Or cell.ColumnIndex = 6 Then
+                    cell.Value = ""
 
                 End If
             Next
