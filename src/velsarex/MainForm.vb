@@ -68,19 +68,19 @@ Partial Public Class MainForm
         ' give 10 groups.
         danyuangeshu = Me.DataGridViewX1.Rows.Count / 10
         ' Indices 1 to danyuangeshu hold the group means, and index 0 is never used.
-        Dim L(danyuangeshu) As Double
+        Dim groupMeans(danyuangeshu) As Double
         Dim groupNumber As Integer = 0
         Dim rowsInGroup As Integer
         Dim groupSum As Double
         ' Every tenth row closes a group. That group's mean of column 8 goes into column 9 of the
-        ' group's first row (k1 - 9) and into L.
+        ' group's first row (k1 - 9) and into groupMeans.
         For k1 = 0 To Me.DataGridViewX1.Rows.Count - 1
             rowsInGroup += 1
             groupSum += Val(Me.DataGridViewX1.Rows(k1).Cells(8).Value)
             If rowsInGroup = 10 Then
                 groupNumber += 1
                 Me.DataGridViewX1.Rows(k1 - 9).Cells(9).Value = Math.Round(groupSum / 10, 1).ToString("0.0")
-                L(groupNumber) = Math.Round(groupSum / 10, 1)
+                groupMeans(groupNumber) = Math.Round(groupSum / 10, 1)
                 groupSum = 0
                 rowsInGroup = 0
             End If
@@ -132,102 +132,102 @@ Partial Public Class MainForm
             Next
             mean = Math.Round(meanSum / (danyuangeshu), 1)
         End If
-        ' This is an ascending bubble sort over L(1) to L(danyuangeshu). Afterwards L(1) is the
-        ' smallest group mean, which the code below relies on.
+        ' This is an ascending bubble sort over groupMeans(1) to groupMeans(danyuangeshu). Afterwards
+        ' groupMeans(1) is the smallest group mean, which the code below relies on.
         For pass = 1 To danyuangeshu
             For n = 1 To danyuangeshu - 1
-                If L(n) > L(n + 1) Then
-                    Dim smaller As Double = L(n + 1)
-                    L(n + 1) = L(n)
-                    L(n) = smaller
+                If groupMeans(n) > groupMeans(n + 1) Then
+                    Dim smaller As Double = groupMeans(n + 1)
+                    groupMeans(n + 1) = groupMeans(n)
+                    groupMeans(n) = smaller
                 End If
             Next
         Next
-        Dim liei As Double
-        Dim preci As Double
+        Dim characteristic As Double
+        Dim grade As Double
         If youbiaozhuncha Then
             ' When the relative spread is at most 0.21, the characteristic value is mean - 1.8 ×
             ' deviation. For example, a mean of 30.0 and a deviation of 2.00 give 26.4. Otherwise
             ' the smallest group mean is used.
             If variation <= 0.21 Then
-                liei = Math.Round(mean - (1.8 * deviation), 1)
-                Me.TextBoxX16.Text = liei.ToString("0.0")
+                characteristic = Math.Round(mean - (1.8 * deviation), 1)
+                Me.TextBoxX16.Text = characteristic.ToString("0.0")
             Else
-                Me.TextBoxX16.Text = L(1).ToString("0.0")
+                Me.TextBoxX16.Text = groupMeans(1).ToString("0.0")
             End If
             Me.TextBoxX9.Text = mean.ToString("0.0")
             Me.TextBoxX10.Text = deviation.ToString("0.00")
             Me.TextBoxX11.Text = variation.ToString("0.00")
         Else
-            Me.TextBoxX16.Text = L(1).ToString("0.0")
+            Me.TextBoxX16.Text = groupMeans(1).ToString("0.0")
             Me.TextBoxX9.Text = mean.ToString("0.0")
             Me.TextBoxX10.Text = "-"
             Me.TextBoxX11.Text = "-"
         End If
 
 
-        Me.TextBoxX8.Text = L(1).ToString("0.0")
+        Me.TextBoxX8.Text = groupMeans(1).ToString("0.0")
         ' Each ladder checks from the highest class downward and keeps the first class whose mean
-        ' and characteristic thresholds both hold. If none match, preci stays 0.
+        ' and characteristic thresholds both hold. If none match, grade stays 0.
         If Me.ComboBox5.Text = "鸟嘧啶" Then
             If youbiaozhuncha And variation <= 0.21 Then
-                If mean >= 25 And liei >= 18 Then
-                    preci = 25
-                ElseIf mean >= 20 And liei >= 14 Then
-                    preci = 20
-                ElseIf mean >= 15 And liei >= 10 Then
-                    preci = 15
-                ElseIf mean >= 10 And liei >= 6.5 Then
-                    preci = 10
-                ElseIf mean >= 7.5 And liei >= 5 Then
-                    preci = 7.5
+                If mean >= 25 And characteristic >= 18 Then
+                    grade = 25
+                ElseIf mean >= 20 And characteristic >= 14 Then
+                    grade = 20
+                ElseIf mean >= 15 And characteristic >= 10 Then
+                    grade = 15
+                ElseIf mean >= 10 And characteristic >= 6.5 Then
+                    grade = 10
+                ElseIf mean >= 7.5 And characteristic >= 5 Then
+                    grade = 7.5
                 End If
             Else
-                If mean >= 25 And L(1) >= 22 Then
-                    preci = 25
-                ElseIf mean >= 20 And L(1) >= 16 Then
-                    preci = 20
-                ElseIf mean >= 15 And L(1) >= 12 Then
-                    preci = 15
-                ElseIf mean >= 10 And L(1) >= 7.5 Then
-                    preci = 10
-                ElseIf mean >= 7.5 And L(1) >= 5.5 Then
-                    preci = 7.5
+                If mean >= 25 And groupMeans(1) >= 22 Then
+                    grade = 25
+                ElseIf mean >= 20 And groupMeans(1) >= 16 Then
+                    grade = 20
+                ElseIf mean >= 15 And groupMeans(1) >= 12 Then
+                    grade = 15
+                ElseIf mean >= 10 And groupMeans(1) >= 7.5 Then
+                    grade = 10
+                ElseIf mean >= 7.5 And groupMeans(1) >= 5.5 Then
+                    grade = 7.5
                 End If
             End If
 
         ElseIf Me.ComboBox5.Text = "尼马隆" Then
             If youbiaozhuncha And variation <= 0.21 Then
-                If mean >= 30 And liei >= 22 Then
-                    preci = 30
-                ElseIf mean >= 25 And liei >= 18 Then
-                    preci = 25
-                ElseIf mean >= 20 And liei >= 14 Then
-                    preci = 20
-                ElseIf mean >= 15 And liei >= 10 Then
-                    preci = 15
-                ElseIf mean >= 10 And liei >= 6.5 Then
-                    preci = 10
+                If mean >= 30 And characteristic >= 22 Then
+                    grade = 30
+                ElseIf mean >= 25 And characteristic >= 18 Then
+                    grade = 25
+                ElseIf mean >= 20 And characteristic >= 14 Then
+                    grade = 20
+                ElseIf mean >= 15 And characteristic >= 10 Then
+                    grade = 15
+                ElseIf mean >= 10 And characteristic >= 6.5 Then
+                    grade = 10
                 End If
             Else
-                If mean >= 30 And L(1) >= 25 Then
-                    preci = 30
-                ElseIf mean >= 25 And L(1) >= 22 Then
-                    preci = 25
-                ElseIf mean >= 20 And L(1) >= 16 Then
-                    preci = 20
-                ElseIf mean >= 15 And L(1) >= 12 Then
-                    preci = 15
-                ElseIf mean >= 10 And L(1) >= 7.5 Then
-                    preci = 10
+                If mean >= 30 And groupMeans(1) >= 25 Then
+                    grade = 30
+                ElseIf mean >= 25 And groupMeans(1) >= 22 Then
+                    grade = 25
+                ElseIf mean >= 20 And groupMeans(1) >= 16 Then
+                    grade = 20
+                ElseIf mean >= 15 And groupMeans(1) >= 12 Then
+                    grade = 15
+                ElseIf mean >= 10 And groupMeans(1) >= 7.5 Then
+                    grade = 10
                 End If
             End If
         End If
         If Not Me.ComboBox7.Text = "" Then
             ' Mid from position 3 drops the first two characters, and Val reads the number that
-            ' follows. The result passes when that number is at most preci. An empty selection
+            ' follows. The result passes when that number is at most grade. An empty selection
             ' leaves the previous verdict in TextBoxX17.
-            If Val(Mid(Me.ComboBox7.Text, 3)) <= preci Then
+            If Val(Mid(Me.ComboBox7.Text, 3)) <= grade Then
                 Me.TextBoxX17.Text = "合格"
             Else
                 Me.TextBoxX17.Text = "不合格"
