@@ -22,10 +22,7 @@ Namespace Startup
 
         <STAThread>
         Friend Shared Sub Main(ByVal args As String())
-            Try
-                System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(UseCompatibleTextRendering)
-            Finally
-            End Try
+            System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(UseCompatibleTextRendering)
             My.Application.Run(args)
         End Sub
 
@@ -49,7 +46,7 @@ Namespace Startup
                     Dim memberSql As String = AppResources.Messages.GetString(202)
                     Dim memberCommand As New OleDbCommand(memberSql, connection)
                     Dim memberReader As OleDbDataReader = memberCommand.ExecuteReader()
-                    Dim memberNames As String() = New String(-1) {}
+                    Dim memberNames As String() = {}
                     Dim memberCount As Integer = 0
                     While memberReader.Read()
                         My.Forms.MainForm.DataGridViewX2.Rows.Add()
